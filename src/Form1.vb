@@ -208,6 +208,7 @@ Public Class Form1
         Cursor.Current = Cursors.WaitCursor
         modLoc = lblLoc.Text.Trim
         modNombre = lblNombre.Text.Trim
+        If chkPdv.Checked Then mPdv = "1" Else mPdv = "0"
         If Len(lblLoc.Text) = 0 Then
             MessageBox.Show("Debe seleccionar una localización", "Seleccionar localización", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
@@ -219,6 +220,14 @@ Public Class Form1
         End If
 
         Cursor.Current = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a form with a menu that is closed during Load is still shown after Load and fails
+    ''' in SetMenu. Letting go of the menu once it is closed lets it close as it does on Windows.
+    ''' </summary>
+    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Me.Menu = Nothing
     End Sub
 
     Private Sub Carga_ParametrosImagenes()

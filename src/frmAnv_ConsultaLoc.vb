@@ -154,7 +154,8 @@ Public Class frmAnv_ConsultaLoc
             dapLoc.Fill(dasLoc, "TblGrid")
             If Not dasLoc Is Nothing Then
                 grdLoc.DataSource = dasLoc.Tables("TblGrid")
-                grdLoc.TableStyles.Add(DataGridTableStyle1)
+                ' InitializeComponent already added it; Mono refuses the same style twice.
+                If Not grdLoc.TableStyles.Contains(DataGridTableStyle1) Then grdLoc.TableStyles.Add(DataGridTableStyle1)
                 davLoc = dasLoc.Tables("TblGrid").DefaultView
                 ' Row 0 is selected only when the query returned rows.
                 If grdLoc.CurrentRowIndex <> -1 Then

@@ -42,7 +42,7 @@ Partial Class frmCnr_TraerVtaPorFecha
     Friend WithEvents Label4 As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.Resources.ComponentResourceManager = New System.Resources.ComponentResourceManager(GetType(frmCnr_TraerVtaPorFecha))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCnr_TraerVtaPorFecha))
         Me.lblAvance = New System.Windows.Forms.Label
         Me.lblFecMsg = New System.Windows.Forms.Label
         Me.lblAcuDia = New System.Windows.Forms.Label

@@ -162,6 +162,8 @@ Public Class frmCnr_TraerVtaPorFecha
                 Case "0"
                     Descompacta_Bkmmddaaaa()
                 Case "1"
+                    ' Pdv days have no local bundle, so each one is fetched.
+                    bolErrTransf = True
             End Select
             'ErrTransf es TRUE, si no existe el BK en la compu
             If bolErrTransf Then
