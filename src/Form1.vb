@@ -31,6 +31,7 @@ Public Class Form1
     Dim strPF As String
     Dim strVerSO As String
     Dim strVerSft As String
+    Dim bolCargando, bolCerrarAlCargar As Boolean
 
     Public Sub New()
         MyBase.New()
@@ -223,11 +224,22 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Under Mono a form with a menu that is closed during Load is still shown after Load and fails
-    ''' in SetMenu. Letting go of the menu once it is closed lets it close as it does on Windows.
+    ''' Windows closes a form that its Load closes once Load has ended. Mono closes it at once, and a
+    ''' message box shown after that takes the quit message, so the program never ends. The close is
+    ''' held until Load has ended, as on Windows.
     ''' </summary>
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        Me.Menu = Nothing
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        bolCargando = True
+        MyBase.OnLoad(e)
+        bolCargando = False
+        If bolCerrarAlCargar Then BeginInvoke(New MethodInvoker(AddressOf Close))
+    End Sub
+
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If bolCargando Then
+            e.Cancel = True
+            bolCerrarAlCargar = True
+        End If
     End Sub
 
     Private Sub Carga_ParametrosImagenes()

@@ -1,0 +1,38 @@
+''' <summary>
+''' The start, Form1.Main: without ss.dat it refuses twice and closes; its Load still tests the
+''' BDCnr connection and shows the result in lblMsgBD.
+''' </summary>
+Public Class InicioPruebas
+
+    <Test>
+    Public Sub SinSsDatRechazaYCierra()
+        Dim principal = MireZa.My.MyProject.Forms.Form1
+        Dialogos.Atender(Dialogos.Boton(DialogResult.OK), Dialogos.Boton(DialogResult.OK))
+        Form1.Main()
+        Dialogos.Comprobar()
+        Assert.AreEqual(2, Dialogos.Mensajes.Count)
+        Assert.That(Dialogos.Mensajes, Has.All.StartsWith("No localizó el archivo ss.dat"))
+        Assert.IsTrue(principal.IsDisposed)
+        Assert.AreEqual("Interfase a Comunicación remota Activada.  BDCnr con conexión.", principal.lblMsgBD.Text)
+        Assert.AreEqual(Drawing.Color.Blue, principal.lblMsgBD.ForeColor)
+    End Sub
+
+    <Test>
+    Public Sub SinServidorQueRespondaLoMuestraEnRojoYDesactivaAltaYConsulta()
+        Entorno.Detener()
+        Try
+            Dim principal = MireZa.My.MyProject.Forms.Form1
+            Dialogos.Atender(Dialogos.Boton(DialogResult.OK), Dialogos.Boton(DialogResult.OK))
+            Form1.Main()
+            Dialogos.Comprobar()
+            Assert.AreEqual("Interfase a Comunicación remota.  BDCnr sin conexión.", principal.lblMsgBD.Text)
+            Assert.AreEqual(Drawing.Color.Red, principal.lblMsgBD.ForeColor)
+            Assert.IsFalse(principal.tbaPrincipal.Buttons(2).Enabled Or principal.tbaPrincipal.Buttons(4).Enabled Or principal.mnuAltLoc.Enabled Or principal.mnuConLoc.Enabled)
+            Assert.IsTrue(principal.tbaPrincipal.Buttons(6).Enabled)
+        Finally
+            Entorno.Arrancar()
+        End Try
+        Assert.AreEqual("", New Form1().PruebaConexion_BDCnr())
+    End Sub
+
+End Class
