@@ -38,6 +38,7 @@ Namespace CrystalDecisions.Windows.Forms
         Public Sub New()
             Multiline = True
             Me.ReadOnly = True
+            TabStop = False
             WordWrap = False
             ScrollBars = Global.System.Windows.Forms.ScrollBars.Both
             Font = New Drawing.Font(Drawing.FontFamily.GenericMonospace, 9)
