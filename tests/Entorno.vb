@@ -17,7 +17,7 @@ Public Class Entorno
 
     <OneTimeSetUp>
     Public Sub Preparar()
-        For Each carpeta In {"TrfCnr", "BDrive", "SierraBDBak"}
+        For Each carpeta In {"TrfCnr", "BDrive", "SierraDocs"}
             If Directory.Exists(Path.Combine(Raiz, carpeta)) Then Directory.Delete(Path.Combine(Raiz, carpeta), True)
         Next
         Directory.CreateDirectory(Raiz)

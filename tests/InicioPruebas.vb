@@ -1,18 +1,29 @@
 ''' <summary>
-''' The start, Form1.Main: without ss.dat it refuses twice and closes; its Load still tests the
-''' BDCnr connection and shows the result in lblMsgBD.
+''' The start, Form1.Main: it shows the logos, refuses twice without ss.dat and closes; its Load
+''' still tests the BDCnr connection and shows the result in lblMsgBD.
 ''' </summary>
 Public Class InicioPruebas
 
     <Test>
     Public Sub SinSsDatRechazaYCierra()
+        Directory.CreateDirectory("/t/SierraDocs/Imag")
+        Using logo As New Drawing.Bitmap(40, 10)
+            logo.Save("/t/SierraDocs/Imag/Sierra4.jpg", Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
         Dim principal = MireZa.My.MyProject.Forms.Form1
-        Dialogos.Atender(Dialogos.Boton(DialogResult.OK), Dialogos.Boton(DialogResult.OK))
+        Dim logos As Drawing.Size() = Nothing
+        Dialogos.Atender(
+            Sub(caja)
+                logos = {principal.PicSierra.Image.Size, principal.PicLogo.Image.Size}
+                Dialogos.Boton(DialogResult.OK)(caja)
+            End Sub,
+            Dialogos.Boton(DialogResult.OK))
         Form1.Main()
         Dialogos.Comprobar()
         Assert.AreEqual(2, Dialogos.Mensajes.Count)
         Assert.That(Dialogos.Mensajes, Has.All.StartsWith("No localizó el archivo ss.dat"))
         Assert.IsTrue(principal.IsDisposed)
+        Assert.AreEqual({New Drawing.Size(40, 10), New Drawing.Size(96, 32)}, logos, "Sierra4.jpg shown, the missing Sierra1x.png leaves the placeholder")
         Assert.AreEqual("Interfase a Comunicación remota Activada.  BDCnr con conexión.", principal.lblMsgBD.Text)
         Assert.AreEqual(Drawing.Color.Blue, principal.lblMsgBD.ForeColor)
     End Sub
