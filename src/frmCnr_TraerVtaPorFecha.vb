@@ -117,8 +117,9 @@ Public Class frmCnr_TraerVtaPorFecha
                         lblAcuDia.Visible = True
                         lblFecMsg.Visible = True
                         lblAvance.Visible = True
-                        ' The worker thread sets labels and the progress bar directly. This
-                        ' setting stops those calls from raising cross-thread exceptions.
+                        ' The worker thread hands its labels, progress bar and closing message
+                        ' to the form's thread (Invoke); set from the worker, they raced with the
+                        ' form's painting and could crash the program under Mono.
                         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
                         thdTrabajo = New System.Threading.Thread(AddressOf Acumula_Fechas)
                         thdTrabajo.Start()
@@ -135,15 +136,19 @@ Public Class frmCnr_TraerVtaPorFecha
         intDiasAcum = 0
         intMax = intMaxFecha
 
-        Parametros_ProgressBar()
-        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        Invoke(New MethodInvoker(Sub()
+            Parametros_ProgressBar()
+            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        End Sub))
         For intFecha = 1 To intMaxFecha
             strFecha = datFecha.ToString
-            PBar1.PerformStep()
-            ' Keeps the first 10 characters of the culture-formatted date.
-            lblFecMsg.Text = Mid(strFecha, 1, 10)
-            ' For example, day 2 of 4 shows "50.0%".
-            lblAvance.Text = Format(intFecha / intMaxFecha, "##0.0%").ToString
+            Invoke(New MethodInvoker(Sub()
+                PBar1.PerformStep()
+                ' Keeps the first 10 characters of the culture-formatted date.
+                lblFecMsg.Text = Mid(strFecha, 1, 10)
+                ' For example, day 2 of 4 shows "50.0%".
+                lblAvance.Text = Format(intFecha / intMaxFecha, "##0.0%").ToString
+            End Sub))
 
             ' Pads the location to three digits: "7" becomes "007".
             strLoc = Format(CInt(modLoc), "000")
@@ -184,15 +189,17 @@ Public Class frmCnr_TraerVtaPorFecha
             End If
             datFecha = datFecha.AddDays(1)
         Next intFecha
-        System.Windows.Forms.Cursor.Current = Cursors.Default
-        PBar1.Visible = False
-        lblAcuDia.Visible = False
-        lblFecMsg.Visible = False
-        lblAvance.Visible = False
-        ' The summary appears only when the range spans more than one day.
-        If DateTime.Compare(dtpFecha1.Value, dtpFecha2.Value) <> 0 Then
-            MessageBox.Show("Fueron transferidos " & intDiasAcum.ToString & " dias, de " & intMaxFecha.ToString & " solicitados", "Fin de proceso", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        End If
+        Invoke(New MethodInvoker(Sub()
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            PBar1.Visible = False
+            lblAcuDia.Visible = False
+            lblFecMsg.Visible = False
+            lblAvance.Visible = False
+            ' The summary appears only when the range spans more than one day.
+            If DateTime.Compare(dtpFecha1.Value, dtpFecha2.Value) <> 0 Then
+                MessageBox.Show("Fueron transferidos " & intDiasAcum.ToString & " dias, de " & intMaxFecha.ToString & " solicitados", "Fin de proceso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+        End Sub))
     End Sub
     Private Sub Borrar_archivos()
         ChDir(mstrPathTrf)
