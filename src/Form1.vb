@@ -57,6 +57,7 @@ Public Class Form1
                 Beep()
                 MessageBox.Show("Este sistema ya está en ejecución...", "Transferencia de Ventas", MessageBoxButtons.OK, MessageBoxIcon.Hand)
                 Me.Close()
+                Exit Sub
             End If
         End If
         '--------------------------------------------------------------------------------------------------
@@ -157,6 +158,7 @@ Public Class Form1
                     lblLoc.Text = Module1.modLoc
                     lblNombre.Text = Module1.modNombreLoc
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             Case 6 'transferencia
                 modLoc = lblLoc.Text.Trim
@@ -178,6 +180,7 @@ Public Class Form1
                     Dim frmCnr_TraerVtaPorFecha As frmCnr_TraerVtaPorFecha = New frmCnr_TraerVtaPorFecha
                     frmCnr_TraerVtaPorFecha.ShowDialog()
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
         End Select
     End Sub
@@ -217,6 +220,7 @@ Public Class Form1
                 Dim frmCnr_TraerVtaPorFecha As frmCnr_TraerVtaPorFecha = New frmCnr_TraerVtaPorFecha
                 frmCnr_TraerVtaPorFecha.ShowDialog()
             Catch ex As Exception
+                MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
 

@@ -300,6 +300,9 @@ Public Class frmAnv_AltaLoc
         '   Rutina para leer las localizaciones
         Try
             bolExisteRegistro = False
+            ' A key that is not in the table shows empty fields, not the last location's.
+            cstrLoc2.Clear()
+            cstrUrl2.Clear()
             ' Every routine shares this one connection object and opens it itself. It must be
             ' closed before the next routine opens it, because an open SqlConnection cannot be
             ' opened again.
@@ -335,7 +338,7 @@ Public Class frmAnv_AltaLoc
         Finally
             cmdLoc.Dispose()
             dapLoc.Dispose()
-            DarLoc.Close()
+            If DarLoc IsNot Nothing Then DarLoc.Close()
             cnnBDCnr.Close()
             cnnBDCnr.Dispose()
         End Try

@@ -83,7 +83,7 @@ Public Class frmAnv_ConsultaLoc
                     modDataView = davLoc
                     frmImpLoc.ShowDialog()
                 Catch exc As Exception
-
+                    MessageBox.Show(exc.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
         End Select
     End Sub

@@ -121,6 +121,9 @@ Public Class frmCnr_TraerVtaPorFecha
                         ' to the form's thread (Invoke); set from the worker, they raced with the
                         ' form's painting and could crash the program under Mono.
                         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+                        ' Iniciar stays off until the worker has ended, so one run uses the fields
+                        ' and the zip component at a time.
+                        tbaPrincipal.Buttons(1).Enabled = False
                         thdTrabajo = New System.Threading.Thread(AddressOf Acumula_Fechas)
                         thdTrabajo.Start()
                     End If
@@ -182,9 +185,9 @@ Public Class frmCnr_TraerVtaPorFecha
                             Crear_back()
                         Case "1"
                     End Select
-                    ' Only days that had to be downloaded are counted. Days already in the local
-                    ' bundle are skipped and do not appear in the summary.
-                    intDiasAcum = intDiasAcum + 1
+                    ' Only days that had to be downloaded, and that reached the bundle, are counted.
+                    ' Days already in the local bundle are skipped and do not appear in the summary.
+                    If Not bolErrTransf Then intDiasAcum = intDiasAcum + 1
                 End If
             End If
             datFecha = datFecha.AddDays(1)
@@ -195,6 +198,7 @@ Public Class frmCnr_TraerVtaPorFecha
             lblAcuDia.Visible = False
             lblFecMsg.Visible = False
             lblAvance.Visible = False
+            tbaPrincipal.Buttons(1).Enabled = True
             ' The summary appears only when the range spans more than one day.
             If DateTime.Compare(dtpFecha1.Value, dtpFecha2.Value) <> 0 Then
                 MessageBox.Show("Fueron transferidos " & intDiasAcum.ToString & " dias, de " & intMaxFecha.ToString & " solicitados", "Fin de proceso", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -297,7 +301,7 @@ Public Class frmCnr_TraerVtaPorFecha
                 End If
 
             Case "1"
-                strBk = Mid(CurDir(), 1, 2) & "\SierraBDBak\Pdv\" & Today.Year & "\" & strBKmmddaaaa
+                strBk = Mid(CurDir(), 1, 2) & "\SierraBDBak\Pdv\" & datFecha.Year & "\" & strBKmmddaaaa
                 Try
                     FileCopy(strBKmmddaaaa, strBk)
                 Catch Ehistorial
@@ -338,14 +342,17 @@ Public Class frmCnr_TraerVtaPorFecha
 
             End With
         Catch eNew
+            ' The day is not counted, and its file stays in Transf.
+            bolErrTransf = True
+            Exit Sub
         Finally
             ' Cerramos el archivo
             ZipForge1.CloseArchive()
         End Try
 
         Try
-            ' The extracted day file is removed once it is added to the bundle. Errors, including
-            ' a failed add, are ignored.
+            ' The extracted day file is removed once it is added to the bundle. A failed delete is
+            ' ignored.
             Kill(strBKmmddaaaa)
         Catch eBKmmdd
         End Try

@@ -57,6 +57,9 @@ Public Class AltaPruebas
             Entorno.Llamar(alta.txtClave, "OnKeyDown", New KeyEventArgs(Keys.Down))
             Assert.AreEqual({"Sur", "http://sur"}, {alta.cstrLoc2.Text, alta.cstrUrl2.Text})
             Assert.IsTrue(alta.tbaPrincipal.Buttons(13).Enabled)
+            alta.txtClave.Text = "006"
+            Assert.AreEqual({"", ""}, {alta.cstrLoc2.Text, alta.cstrUrl2.Text}, "a key not in the table keeps nothing of the one before")
+            alta.txtClave.Text = "005"
             alta.cstrLoc2.Text = "Sur Dos"
             alta.cstrUrl2.Text = "http://sur2"
             Entorno.Pulsar(alta.tbaPrincipal, 9)
@@ -66,6 +69,24 @@ Public Class AltaPruebas
         Dim filas = Entorno.Tabla()
         Assert.AreEqual(1, filas.Rows.Count)
         Assert.AreEqual({"005", "Sur Dos", "http://sur2"}, filas.Rows(0).ItemArray.Take(3))
+    End Sub
+
+    <Test>
+    Public Sub SinBaseDeDatosLaClaveAvisaDelError()
+        Dim cadena = Module1.modstrCnnBDCNR
+        Using alta As New frmAnv_AltaLoc
+            alta.Show()
+            Module1.modstrCnnBDCNR = cadena.Replace("Catalog=BDCnr", "Catalog=BDNinguna")
+            Dialogos.Atender(Dialogos.Boton(DialogResult.OK))
+            Try
+                alta.txtClave.Text = "004"
+            Finally
+                Module1.modstrCnnBDCNR = cadena
+            End Try
+            Dialogos.Comprobar()
+            Assert.AreEqual(1, Dialogos.Mensajes.Count)
+            Assert.IsFalse(alta.tbaPrincipal.Buttons(13).Enabled)
+        End Using
     End Sub
 
     <Test>

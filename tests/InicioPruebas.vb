@@ -29,6 +29,22 @@ Public Class InicioPruebas
     End Sub
 
     <Test>
+    Public Sub OtraCopiaEnEjecucionSoloAvisaYCierra()
+        ' A process that carries this process's name stands for the copy already running.
+        Dim copia = Path.Combine(Path.GetTempPath(), Diagnostics.Process.GetCurrentProcess().ProcessName)
+        File.Copy("/bin/sleep", copia, True)
+        Dim otra = Diagnostics.Process.Start(copia, "60")
+        Try
+            Dialogos.Atender(Dialogos.Boton(DialogResult.OK), Dialogos.Boton(DialogResult.OK), Dialogos.Boton(DialogResult.OK))
+            Form1.Main()
+        Finally
+            otra.Kill()
+        End Try
+        Assert.AreEqual({"Este sistema ya está en ejecución..."}, Dialogos.Mensajes)
+        Dialogos.Atender()
+    End Sub
+
+    <Test>
     Public Sub SinServidorQueRespondaLoMuestraEnRojoYDesactivaAltaYConsulta()
         Entorno.Detener()
         Try

@@ -10,6 +10,7 @@ Public Class TraerVentasPruebas
     Private ReadOnly Web As String = Path.Combine(Path.GetTempPath(), "MireZaWeb")
     Private ReadOnly pedidos As New List(Of String)
     Private servidor As HttpListener
+    Private iniciarDurante, iniciarAlFinal As Boolean
     Private ReadOnly Dia1 As Date = Today.AddDays(-3), Dia2 As Date = Today.AddDays(-2), Dia3 As Date = Today.AddDays(-1)
 
     <OneTimeSetUp>
@@ -66,6 +67,7 @@ Public Class TraerVentasPruebas
         Entorno.Pulsar(principal.tbaPrincipal, 6)
         Dialogos.Comprobar()
         Assert.AreEqual({"Fueron transferidos 1 dias, de 3 solicitados"}, Dialogos.Mensajes)
+        Assert.AreEqual({False, True}, {iniciarDurante, iniciarAlFinal}, "Iniciar is off while the days are fetched")
         Assert.IsFalse(pedidos.Contains("/bdrive/zback/" & Pos(Dia1)))
         Assert.AreEqual("servidor 2", File.ReadAllText("/t/BDrive/ZBack007/" & Pos(Dia2)))
         Assert.AreEqual("servidor 2", File.ReadAllText("/t/BDrive/ZBack/" & Pos(Dia2)))
@@ -131,7 +133,7 @@ Public Class TraerVentasPruebas
 
     ''' <summary>
     ''' The steps of Traer ventas: the range, Iniciar, then the closing message, after which the form
-    ''' is closed.
+    ''' is closed. It keeps whether Iniciar was on just after the press and at the closing message.
     ''' </summary>
     Private Sub Traer(ByVal antes As Action(Of frmCnr_TraerVtaPorFecha), ByVal desde As Date, ByVal hasta As Date)
         Dim traer As frmCnr_TraerVtaPorFecha = Nothing
@@ -142,8 +144,10 @@ Public Class TraerVentasPruebas
                 traer.dtpFecha1.Value = desde
                 traer.dtpFecha2.Value = hasta
                 Entorno.Pulsar(traer.tbaPrincipal, 1)
+                iniciarDurante = traer.tbaPrincipal.Buttons(1).Enabled
             End Sub,
             Sub(caja)
+                iniciarAlFinal = traer.tbaPrincipal.Buttons(1).Enabled
                 Dialogos.Boton(DialogResult.OK)(caja)
                 traer.BeginInvoke(New MethodInvoker(AddressOf traer.Close))
             End Sub)
