@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The start, Form1.Main: it shows the logos, refuses twice without ss.dat and closes; its Load
-''' still tests the BDCnr connection and shows the result in lblMsgBD.
+''' still tests the BDCnr connection and shows the result in lblMsgBD. A second copy only warns and
+''' closes.
 ''' </summary>
 Public Class InicioPruebas
 
