@@ -45,7 +45,7 @@ Public Class Form1
         System.Windows.Forms.Application.Run(My.Forms.Form1)
     End Sub
 
-    Private Sub frmAnv_MenuLoad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The image paths must be set from modPathImag before the logo is shown.
         Call Carga_ParametrosImagenes()
         claExhibeLogo.clase_ExhibeLogo()

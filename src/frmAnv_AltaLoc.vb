@@ -48,7 +48,7 @@ Public Class frmAnv_AltaLoc
 
 #End Region
 
-    Private Sub frmCnr_AltaLoc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAnv_AltaLoc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '   Rutina de inicio del form
         Try
             ' A missing or unreadable logo is ignored, so the form still opens.
@@ -65,7 +65,7 @@ Public Class frmAnv_AltaLoc
     ''' <summary>
     ''' Leaves the fields empty and locked so the next showing starts at key entry.
     ''' </summary>
-    Private Sub frmCnr_AltaLoc_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmAnv_AltaLoc_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Inicializar_camposTxt()
         ActivarInactivar_controles(False)
         txtClave.Enabled = True

@@ -27,7 +27,7 @@ Public Class frmAnv_ConsultaLoc
     Dim intColAnt As Integer = -1
     Dim strColSort As String
 
-    Private Sub frmCnr_ConsultarLoc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAnv_ConsultaLoc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             PicLogo.Image = Image.FromFile(modPathImag & "\sierra1x.png")
         Catch exc As Exception

@@ -22,11 +22,11 @@ Public Class frmAnv_ImprimeLoc
     Dim strLoc As String
     Dim cyrLoc As New cyrRepLoc
 
-    Private Sub frmCnr_ImprimeLoc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAnv_ImprimeLoc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ExhibeRepLoc()
     End Sub
 
-    Private Sub frmCnr_ImprimeLoc_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub frmAnv_ImprimeLoc_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
     End Sub
 
     Private Sub ExhibeRepLoc()
