@@ -176,7 +176,7 @@ Public Class frmAnv_AltaLoc
                 '  Guardar localización anterior
                 modcLave = txtClave.Text
             Catch Ex As Exception
-                MessageBox.Show(Ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 dapLoc.Dispose()
                 Beep()
@@ -186,7 +186,7 @@ Public Class frmAnv_AltaLoc
                 ' Gives an eight-digit yyyyMMdd string. The time string below follows the current
                 ' culture's long time format.
                 strFechag = Format(Today.Date, "yyyyMMdd")
-                strHorag = TimeOfDay.ToLongTimeString.ToString
+                strHorag = TimeOfDay.ToLongTimeString
 
                 ' The INSERT has no column list, so the values map to the table's column order:
                 ' key, name, URL, date, time, eleven '0' values and a final NULL.
@@ -217,7 +217,7 @@ Public Class frmAnv_AltaLoc
                 '  Guardar localización anterior
                 modcLave = txtClave.Text
             Catch Ex As Exception
-                MessageBox.Show(Ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 dapLoc.Dispose()
                 Beep()
@@ -334,7 +334,7 @@ Public Class frmAnv_AltaLoc
                 End If
             End If
         Catch Ex As Exception
-            MessageBox.Show(Ex.Message.ToString)
+            MessageBox.Show(Ex.Message)
         Finally
             cmdLoc.Dispose()
             dapLoc.Dispose()

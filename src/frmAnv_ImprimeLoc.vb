@@ -45,7 +45,6 @@ Public Class frmAnv_ImprimeLoc
             dapLoc = New SqlDataAdapter(strLoc, cnnBDCNR)
             dasLoc = New DataSet
             dapLoc.Fill(dasLoc, "TblLoc")
-            datLoc = New DataTable
             datLoc = dasLoc.Tables("TblLoc")
             ' The report reads this in-memory table and needs a NombreEmpresa parameter. Any
             ' failure here ends in the message below.

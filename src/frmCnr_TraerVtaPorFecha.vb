@@ -150,7 +150,7 @@ Public Class frmCnr_TraerVtaPorFecha
                 ' Keeps the first 10 characters of the culture-formatted date.
                 lblFecMsg.Text = Mid(strFecha, 1, 10)
                 ' For example, day 2 of 4 shows "50.0%".
-                lblAvance.Text = Format(intFecha / intMaxFecha, "##0.0%").ToString
+                lblAvance.Text = Format(intFecha / intMaxFecha, "##0.0%")
             End Sub))
 
             ' Pads the location to three digits: "7" becomes "007".
