@@ -117,9 +117,9 @@ Public Class frmCnr_TraerVtaPorFecha
                         lblAcuDia.Visible = True
                         lblFecMsg.Visible = True
                         lblAvance.Visible = True
-                        ' The worker thread hands its labels, progress bar and closing message
-                        ' to the form's thread (Invoke); set from the worker, they raced with the
-                        ' form's painting and could crash the program under Mono.
+                        ' The worker still reads lblLoc and chkLoc, so the cross-thread check
+                        ' stays off. What it shows goes to the form's thread (Invoke); set from the
+                        ' worker, it raced with the form's painting and could crash under Mono.
                         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
                         ' Iniciar stays off until the worker has ended, so one run uses the fields
                         ' and the zip component at a time.
